@@ -1,0 +1,88 @@
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Accepts day/month/year text, day first, and rejects days the month cannot have. An empty box
+''' passes.
+''' </summary>
+Public Class EuroDateValidator
+    Inherits System.Web.UI.WebControls.CustomValidator
+
+    Dim TxtBox As TextBox
+
+    ''' <summary>
+    ''' Finds and casts the box named by ControlToValidate. Returns False when no such control
+    ''' exists, and CType throws on a non-TextBox.
+    ''' </summary>
+    Protected Overrides Function ControlPropertiesValid() As Boolean
+        Dim CtlTxtBox As Control
+        CtlTxtBox = FindControl(MyBase.ControlToValidate)
+        If Not (CtlTxtBox Is Nothing) Then
+            TxtBox = CType(CtlTxtBox, TextBox)
+            ControlPropertiesValid = True
+        Else
+            ControlPropertiesValid = False
+        End If
+    End Function
+
+    Protected Overrides Function EvaluateIsValid() As Boolean
+        Dim TestString As String = TxtBox.Text.ToString
+
+        If TestString.Length = 0 Then
+            Return True
+        End If
+        ' Same digits and slashes as the US pattern with day and month swapped; only the group
+        ' names decide which field is which.
+        Dim osRegEx As Regex = New Regex("^(?<day>\d{1,2})/(?<month>\d{1,2})/(?<year>\d{1,4})$")
+        Dim osMatch As Match = osRegEx.Match(TestString)
+        If osMatch.Success Then
+            Dim Day As Integer
+            Dim Month As Integer = CInt(osMatch.Groups("month").Value)
+            Day = CInt(osMatch.Groups("day").Value)
+            Dim Year As Integer = CInt(osMatch.Groups("year").Value)
+            If Not checkrange(Month, 1, 12) Or Not checkrange(Year, 0, 9999) Then
+                EvaluateIsValid = False
+                Return EvaluateIsValid
+            End If
+            EvaluateIsValid = checkday(Year, Month, Day)
+        Else
+            EvaluateIsValid = False
+        End If
+
+    End Function
+    Protected Function checkday(ByVal xYear As Integer, ByVal xMonth As Integer, ByVal xDay As Integer) As Boolean
+        Dim maxDay As Integer = 31
+
+        ' Check for 30 day months
+        If xMonth = 4 Or xMonth = 6 Or xMonth = 9 Or xMonth = 11 Then
+            maxDay = 30
+        ElseIf xMonth = 2 Then ' Handle Feb.(ugh!)
+            If xYear Mod 4 > 0 Then
+                ' Not a leap year
+                maxDay = 28
+            ElseIf xYear Mod 100 = 0 And xYear Mod 400 > 0 Then
+                maxDay = 28
+            Else : maxDay = 29
+            End If
+        End If
+
+        ' Day 0 fails, as does any day past the month's end, such as 31 in month 4.
+        If xDay > maxDay Or xDay < 1 Then
+            checkday = False
+        Else
+            checkday = True
+        End If
+    End Function
+
+    Protected Function checkrange(ByVal wrkstr As Integer, ByVal min As Integer, ByVal max As Integer) As Boolean
+        Dim wrknum As Integer
+        wrknum = wrkstr
+        If wrknum < min Or wrknum > max Then
+            checkrange = False
+        Else
+            checkrange = True
+        End If
+    End Function
+End Class
