@@ -11,13 +11,13 @@ Public Class RangeValidator
     ''' <summary>
     ''' A non-numeric value is ignored, and the earlier limit stays in place.
     ''' </summary>
-    Protected Sub MinimumValue(ByVal value As String)
+    Public Sub MinimumValue(ByVal value As String)
         If IsNumeric(value) Then
             Me.min = value
         End If
 
     End Sub
-    Protected Sub MaximumValue(ByVal value As String)
+    Public Sub MaximumValue(ByVal value As String)
         If IsNumeric(value) Then
             Me.max = value
         End If

@@ -69,4 +69,26 @@ Public Class ValidatorTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub RangeKeepsToTheBoundsAPageSets()
+        Dim range As New RangeValidator
+        range.MinimumValue("1")
+        range.MaximumValue("100")
+        Assert.True(Check(range, "50"))
+        Assert.False(Check(range, "0"))
+        Assert.False(Check(range, "101"))
+        range.MinimumValue("10")
+        range.MinimumValue("abc")
+        Assert.False(Check(range, "5"))
+    End Sub
+
+    <Fact>
+    Public Sub CreditCardWantsThirteenToSixteenDigitsAndTheCheckDigit()
+        Assert.False(Check(New CreditCardValidator, "4111 1111 1111 111a"))
+        Assert.False(Check(New CreditCardValidator, "41111111111111113"))
+        Assert.True(Check(New CreditCardValidator, "4111-1111-1111-1111"))
+        Assert.True(Check(New CreditCardValidator, "378282246310005"))
+        Assert.False(Check(New CreditCardValidator, "4111111111111112"))
+    End Sub
+
 End Class
