@@ -30,7 +30,7 @@ Public Class EmailValidator
         End If
         ' Requires word characters, an @ and a dotted domain. Dots, dashes or plus signs may join
         ' parts before the @, but only dots or dashes after it.
-        Dim osRegEx As Regex = New Regex("\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*")
+        Dim osRegEx As Regex = New Regex("^\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*$")
         Dim osMatch As Match = osRegEx.Match(TestString)
         If osMatch.Success Then
             EvaluateIsValid = True
