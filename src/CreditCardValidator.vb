@@ -29,7 +29,7 @@ Public Class CreditCardValidator
         ' for the length and parity tests.
         TestString = TestString.Replace("-", "")
         TestString = TestString.Replace(" ", "")
-        Dim osRegEx As Regex = New Regex("^\d{13,16}$")
+        Dim osRegEx As Regex = New Regex("^\d{13,16}\z")
         Dim osMatch As Match = osRegEx.Match(TestString)
         If osMatch.Success Then
 

@@ -86,9 +86,15 @@ Public Class ValidatorTests
     Public Sub CreditCardWantsThirteenToSixteenDigitsAndTheCheckDigit()
         Assert.False(Check(New CreditCardValidator, "4111 1111 1111 111a"))
         Assert.False(Check(New CreditCardValidator, "41111111111111113"))
+        Assert.False(Check(New CreditCardValidator, "4111111111111111" & vbLf))
         Assert.True(Check(New CreditCardValidator, "4111-1111-1111-1111"))
         Assert.True(Check(New CreditCardValidator, "378282246310005"))
         Assert.False(Check(New CreditCardValidator, "4111111111111112"))
+    End Sub
+
+    <Fact>
+    Public Sub EmailWantsTheWholeBoxToBeAnAddress()
+        Assert.False(Check(New EmailValidator, "x a.b@example.com y"))
     End Sub
 
 End Class
