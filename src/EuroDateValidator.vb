@@ -28,7 +28,7 @@ Public Class EuroDateValidator
     End Function
 
     Protected Overrides Function EvaluateIsValid() As Boolean
-        Dim TestString As String = TxtBox.Text.ToString
+        Dim TestString As String = TxtBox.Text
 
         If TestString.Length = 0 Then
             Return True

@@ -21,7 +21,7 @@ Public Class IntegerValidator
 
     Protected Overrides Function EvaluateIsValid() As Boolean
 
-        Dim TestString As String = TxtBox.Text.ToString
+        Dim TestString As String = TxtBox.Text
         Dim decPoint As Integer = TestString.IndexOf(".")
 
         EvaluateIsValid = True

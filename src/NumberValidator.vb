@@ -22,7 +22,7 @@ Public Class NumberValidator
     End Function
 
     Protected Overrides Function EvaluateIsValid() As Boolean
-        Dim TestString As String = TxtBox.Text.ToString
+        Dim TestString As String = TxtBox.Text
         EvaluateIsValid = True
 
         ' An empty box passes, so this check alone never makes the field required.

@@ -35,7 +35,7 @@ Public Class RangeValidator
 
     Protected Overrides Function EvaluateIsValid() As Boolean
 
-        Dim TestString As String = TxtBox.Text.ToString
+        Dim TestString As String = TxtBox.Text
 
         ' There is no empty-box shortcut here; IsNumeric rejects an empty string, so a blank box
         ' fails.

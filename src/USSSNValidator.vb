@@ -20,7 +20,7 @@ Public Class USSSNValidator
     End Function
 
     Protected Overrides Function EvaluateIsValid() As Boolean
-        Dim TestString As String = TxtBox.Text.ToString
+        Dim TestString As String = TxtBox.Text
 
         If TestString.Length = 0 Then
             Return True
