@@ -76,10 +76,8 @@ Public Class USDateValidator
         End If
     End Function
 
-    Protected Function checkrange(ByVal wrkstr As Integer, ByVal min As Integer, ByVal max As Integer) As Boolean
-        Dim wrknum As Integer
-        wrknum = wrkstr
-        If wrknum < min Or wrknum > max Then
+    Protected Function checkrange(ByVal value As Integer, ByVal min As Integer, ByVal max As Integer) As Boolean
+        If value < min Or value > max Then
             checkrange = False
         Else
             checkrange = True
