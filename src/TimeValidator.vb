@@ -32,9 +32,9 @@ Public Class TimeValidator
         ' The three-part form is tried first; if it fails, the two-part form below gets a chance.
         Dim osRegEx As Regex = New Regex("(^(?<hour>\d{1,2}):(?<mins>\d{1,2}):(?<sec>\d{1,2})$)")
         Dim osMatch As Match = osRegEx.Match(TestString)
-        Dim hour As String
-        Dim min As String
-        Dim sec As String
+        Dim hour As Integer
+        Dim min As Integer
+        Dim sec As Integer
         If osMatch.Success Then
             hour = CType(osMatch.Groups("hour").Value, Integer)
             min = CType(osMatch.Groups("mins").Value, Integer)
