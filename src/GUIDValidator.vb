@@ -27,7 +27,7 @@ Public Class GUIDValidator
         ElseIf TestString.Length <> 38 Then
             Return False
         End If
-        ' The pattern is exactly 38 characters long, so after the length check it must match the
+        ' The pattern matches exactly 38 characters, so after the length check it must match the
         ' whole input.
         Dim osRegEx As Regex = New Regex("{[a-fA-F\d]{8}-[a-fA-F\d]{4}-[a-fA-F\d]{4}-[a-fA-F\d]{4}-[a-fA-F\d]{12}}")
         Dim osMatch As Match = osRegEx.Match(TestString)
