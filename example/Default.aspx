@@ -1,4 +1,4 @@
-<%@ Page Inherits="Example._Default" %>
+<%@ Page AutoEventWireup="false" Inherits="Example._Default" %>
 <%@ Register TagPrefix="dv" Namespace="DORLERO.Validators" Assembly="DORLEROValidators" %>
 <html>
 <body>
